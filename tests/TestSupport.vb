@@ -1,0 +1,40 @@
+Imports System.Reflection
+
+' Mono's Windows Forms is not made for several threads at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Each test starts and ends without the program's registry key.
+Public MustInherit Class RegistryTest
+    Implements IDisposable
+
+    Protected Sub New()
+        Registry.CurrentUser.DeleteSubKeyTree("software\Mchecker", False)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Registry.CurrentUser.DeleteSubKeyTree("software\Mchecker", False)
+    End Sub
+
+End Class
+
+Friend Module MessageBoxes
+
+    ' Runs the action while a timer closes each message box that it opens; returns their texts.
+    Function Answered(ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If box.GetType().Name = "MessageBoxForm" Then
+                                           texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                           box.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return texts
+    End Function
+
+End Module
