@@ -18,6 +18,7 @@ Public Class regist
         Dim MyNetworkStream As NetworkStream
         Dim Lentgh As Integer
         Dim ex As Exception
+        Dim answer As String
 
 
         '入力チェック E-mail
@@ -50,8 +51,9 @@ Public Class regist
         If MyNetworkStream.CanWrite Then
             Try
                 MyNetworkStream.Write(bytes, 0, bytes.Length)
-                MsgBox(ReceiveData(MyNetworkStream))
-                If (InStr(ReceiveData(MyNetworkStream), "<body>OK</body>", CompareMethod.Text)) <> 0 Then
+                answer = ReceiveData(MyNetworkStream)
+                MsgBox(answer)
+                If (InStr(answer, "<body>OK</body>", CompareMethod.Text)) <> 0 Then
                     MsgBox("ユーザ登録が完了しました。", MsgBoxStyle.Information, "ユーザー登録")
                     Button1.Enabled = False
                     regkey = Registry.CurrentUser.CreateSubKey("software\Mchecker\regist\")
@@ -60,7 +62,7 @@ Public Class regist
                     Me.Close()
                     Exit Try
                 End If
-                If (InStr(ReceiveData(MyNetworkStream), "<body>NG</body>", CompareMethod.Text)) <> 0 Then
+                If (InStr(answer, "<body>NG</body>", CompareMethod.Text)) <> 0 Then
                     MsgBox("ユーザ登録に失敗しました")
                 End If
 

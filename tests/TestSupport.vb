@@ -1,4 +1,7 @@
+Imports System.Net
+Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Threading
 
 ' Mono's Windows Forms is not made for several threads at once.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -13,6 +16,23 @@ Public MustInherit Class RegistryTest
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Registry.CurrentUser.DeleteSubKeyTree("software\Mchecker", False)
+    End Sub
+
+End Class
+
+' Starts the registration server's stand-in (stubs/) in this process, unless one already has port 80.
+Public Class RegistServerFixture
+
+    Public Sub New()
+        Dim listener As New TcpListener(IPAddress.Loopback, 80)
+        Try
+            listener.Start()
+        Catch ex As SocketException
+            Return
+        End Try
+        Dim server As New Thread(Sub() RegistServer.RegistServer.Serve(listener))
+        server.IsBackground = True
+        server.Start()
     End Sub
 
 End Class

@@ -1,0 +1,72 @@
+Public Class RegistTests
+    Inherits RegistryTest
+    Implements IClassFixture(Of RegistServerFixture)
+
+    Private Shared Function Register(ByVal dialog As regist, ByVal name As String, ByVal email1 As String, ByVal email2 As String) As List(Of String)
+        dialog.Show()
+        dialog.reg_name.Text = name
+        dialog.reg_email_1.Text = email1
+        dialog.reg_email_2.Text = email2
+        Return Answered(AddressOf dialog.Button1.PerformClick)
+    End Function
+
+    Private Shared Function Registered() As Boolean
+        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("software\Mchecker\regist")
+        Return key IsNot Nothing AndAlso CStr(key.GetValue("regist")) = "REGOK"
+    End Function
+
+    <Fact>
+    Public Sub Button3OpensTheRegistrationDialog()
+        Dim form As New Form1
+        form.Show()
+        form.Button3.Visible = True
+        Dim opened As regist = Nothing
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   opened = Application.OpenForms.OfType(Of regist)().FirstOrDefault()
+                                   If opened IsNot Nothing Then timer.Stop() : opened.Close()
+                               End Sub
+        timer.Start()
+        form.Button3.PerformClick()
+        timer.Dispose()
+        Assert.NotNull(opened)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationTheServerTakesIsStoredAndCloses()
+        Dim dialog As New regist
+        Assert.Contains("ユーザ登録が完了しました。", Register(dialog, "Taro", "taro@mail.test", "taro@mail.test"))
+        Assert.True(Registered())
+        Assert.True(dialog.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationTheServerRefusesIsReported()
+        Dim dialog As New regist
+        Assert.Contains("ユーザ登録に失敗しました", Register(dialog, "", "taro@mail.test", "taro@mail.test"))
+        Assert.False(Registered())
+        Assert.False(dialog.IsDisposed)
+        dialog.Close()
+    End Sub
+
+    <Theory>
+    <InlineData("taro@mail.test", "jiro@mail.test")>
+    <InlineData("taro.mail.test", "taro.mail.test")>
+    Public Sub AddressesThatDoNotMatchOrLackAnAtAreNotSent(ByVal email1 As String, ByVal email2 As String)
+        Dim dialog As New regist
+        Assert.Equal({"E-mailアドレスを確認してください"}, Register(dialog, "Taro", email1, email2))
+        Assert.False(Registered())
+        Assert.False(dialog.IsDisposed)
+        dialog.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CancelClosesTheDialog()
+        Dim dialog As New regist
+        dialog.Show()
+        dialog.Button2.PerformClick()
+        Assert.True(dialog.IsDisposed)
+    End Sub
+
+End Class
