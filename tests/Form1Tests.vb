@@ -17,15 +17,11 @@ Public Class Form1Tests
     <Fact>
     Public Sub StartShowsTheDefaultsThenTheSavedAccount()
         Dim seen As String() = Nothing
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim form As Form1 = Application.OpenForms.OfType(Of Form1)().First()
-                                   seen = {form.Text}.Concat(Boxes(form)).ToArray()
-                                   form.Close()
-                               End Sub
-        timer.Start()
-        Form1.Main()
-        timer.Dispose()
+        WhileTicking(Sub()
+                         Dim form As Form1 = Application.OpenForms.OfType(Of Form1)().First()
+                         seen = {form.Text}.Concat(Boxes(form)).ToArray()
+                         form.Close()
+                     End Sub, AddressOf Form1.Main)
         Assert.Equal({"Mchecker - setting", "pop.exanple.com", "110", "User", "Password"}, seen)
 
         Dim account As RegistryKey = Registry.CurrentUser.CreateSubKey("software\Mchecker\account")

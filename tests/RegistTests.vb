@@ -21,14 +21,12 @@ Public Class RegistTests
         form.Show()
         form.Button3.Visible = True
         Dim opened As regist = Nothing
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   opened = Application.OpenForms.OfType(Of regist)().FirstOrDefault()
-                                   If opened IsNot Nothing Then timer.Stop() : opened.Close()
-                               End Sub
-        timer.Start()
-        form.Button3.PerformClick()
-        timer.Dispose()
+        WhileTicking(Sub()
+                         If opened Is Nothing Then
+                             opened = Application.OpenForms.OfType(Of regist)().FirstOrDefault()
+                             If opened IsNot Nothing Then opened.Close()
+                         End If
+                     End Sub, AddressOf form.Button3.PerformClick)
         Assert.NotNull(opened)
         form.Close()
     End Sub

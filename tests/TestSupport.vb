@@ -37,23 +37,28 @@ Public Class RegistServerFixture
 
 End Class
 
-Friend Module MessageBoxes
+Friend Module Ticking
 
-    ' Runs the action while a timer closes each message box that it opens; returns their texts.
-    Function Answered(ByVal action As Action) As List(Of String)
-        Dim texts As New List(Of String)
+    ' Runs the action while a timer calls tick every 100 ms, as the action's message loop lets it.
+    Sub WhileTicking(ByVal tick As Action, ByVal action As Action)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If box.GetType().Name = "MessageBoxForm" Then
-                                           texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                           box.Close()
-                                       End If
-                                   Next
-                               End Sub
+        AddHandler timer.Tick, Sub() tick()
         timer.Start()
         action()
         timer.Dispose()
+    End Sub
+
+    ' Runs the action while the timer closes each message box that it opens; returns their texts.
+    Function Answered(ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        WhileTicking(Sub()
+                         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             If box.GetType().Name = "MessageBoxForm" Then
+                                 texts.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                 box.Close()
+                             End If
+                         Next
+                     End Sub, action)
         Return texts
     End Function
 
