@@ -16,9 +16,6 @@ Module http_post
         Try
             myTcpClient.Connect(HostName, PortNumber)
             myNetworkStream = myTcpClient.GetStream()
-            '>220
-            sLine = ReceiveData(myNetworkStream)
-            MsgBox(sLine)
             'GET /regist.cgi HTTP/1.1
             SendData(myNetworkStream, _
                     "GET /regist.cgi HTTP/1.1" & vbCrLf + _
@@ -27,17 +24,12 @@ Module http_post
             sLine = ReceiveData(myNetworkStream)
             MsgBox(sLine)
 
-            '送信
-            SendData(myNetworkStream, "QUIT" + vbCrLf)
-
-            '受信
-            sLine = ReceiveData(myNetworkStream)
-
-
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString, MsgBoxStyle.Critical, "エラー通知")
         Finally
+            myTcpClient.Close()
         End Try
-        Return msg
+        Return sLine
     End Function
     Private Function ReceiveData( _
     ByVal stream As NetworkStream, _

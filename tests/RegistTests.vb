@@ -60,6 +60,13 @@ Public Class RegistTests
     End Sub
 
     <Fact>
+    Public Sub TheEarlierFormGetsTheServersAnswer()
+        Dim reply As String = Nothing
+        Answered(Sub() reply = http_post.regist("www.userreg.example", 80))
+        Assert.Contains("<body>NG</body>", reply)
+    End Sub
+
+    <Fact>
     Public Sub CancelClosesTheDialog()
         Dim dialog As New regist
         dialog.Show()
