@@ -32,20 +32,25 @@ Public Class regist
         End If
 
         'body部の生成
-        body = "email=" & reg_email_1.Text & "&name=" & reg_name.Text & "&soft=Mchecker&var=1.00"
+        body = "email=" & Uri.EscapeDataString(reg_email_1.Text) & "&name=" & Uri.EscapeDataString(reg_name.Text) & "&soft=Mchecker&var=1.00"
         'bodyのサイズ
         Lentgh = body.Length
 
         '送信データの生成
         body = "POST /regist.cgi HTTP/1.0" + vbCrLf + "Host: www.userreg.example:80" + vbCrLf + _
-        "Content-Type: application/x-url-encoded" + vbCrLf + _
+        "Content-Type: application/x-www-form-urlencoded" + vbCrLf + _
         "User-Agent: Mchecker ver 1.00" + vbCrLf + _
         "Content-Length: " & Lentgh & vbCrLf + vbCrLf & _
         body
 
         '送信データのバイト型配列の生成
         MyTcpClient = New TcpClient
-        MyTcpClient.Connect("www.userreg.example", 80)
+        Try
+            MyTcpClient.Connect("www.userreg.example", 80)
+        Catch ex
+            MsgBox(ex.ToString, MsgBoxStyle.Critical, "エラー通知")
+            Exit Sub
+        End Try
         MyNetworkStream = MyTcpClient.GetStream()
         bytes = ASCIIEncoding.ASCII.GetBytes(body)
         If MyNetworkStream.CanWrite Then
@@ -91,7 +96,7 @@ Public Class regist
             sendSize = stream.Read(buf, 0, buf.Length)
             resMemoryStream.Write(buf, 0, sendSize)
             recvData = enc.GetString(resMemoryStream.ToArray)
-        Loop While stream.DataAvailable
+        Loop While sendSize > 0
 
         resMemoryStream.Close()
 

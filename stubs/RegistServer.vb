@@ -38,11 +38,11 @@ Public Module RegistServer
         Dim body(length - 1) As Char
         Dim read As Integer = reader.ReadBlock(body, 0, length)
 
-        ' regist sends the values as they are typed, not escaped.
+        ' regist sends the values form-encoded, as UTF-8.
         Dim fields As New NameValueCollection
         For Each pair As String In New String(body, 0, read).Split("&"c)
             Dim parts As String() = pair.Split(New Char() {"="c}, 2)
-            If parts.Length = 2 Then fields(parts(0)) = parts(1)
+            If parts.Length = 2 Then fields(parts(0)) = WebUtility.UrlDecode(parts(1))
         Next
         Dim result As String = "NG"
         If request Like "POST /regist.cgi *" AndAlso InStr(fields("email"), "@") > 0 AndAlso InStr(fields("email"), ".") > 0 _

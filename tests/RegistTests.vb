@@ -2,6 +2,12 @@ Public Class RegistTests
     Inherits RegistryTest
     Implements IClassFixture(Of RegistServerFixture)
 
+    Private ReadOnly server As RegistServerFixture
+
+    Public Sub New(ByVal server As RegistServerFixture)
+        Me.server = server
+    End Sub
+
     Private Shared Function Register(ByVal dialog As regist, ByVal name As String, ByVal email1 As String, ByVal email2 As String) As List(Of String)
         dialog.Show()
         dialog.reg_name.Text = name
@@ -34,7 +40,15 @@ Public Class RegistTests
     <Fact>
     Public Sub RegistrationTheServerTakesIsStoredAndCloses()
         Dim dialog As New regist
-        Assert.Contains("ユーザ登録が完了しました。", Register(dialog, "Taro", "taro@mail.test", "taro@mail.test"))
+        Dim output As IO.TextWriter = Console.Out
+        Dim printed As New IO.StringWriter
+        Console.SetOut(printed)
+        Try
+            Assert.Contains("ユーザ登録が完了しました。", Register(dialog, "山田太郎", "taro@mail.test", "taro@mail.test"))
+        Finally
+            Console.SetOut(output)
+        End Try
+        Assert.Contains("OK: name=山田太郎 email=taro@mail.test", printed.ToString())
         Assert.True(Registered())
         Assert.True(dialog.IsDisposed)
     End Sub
@@ -46,6 +60,20 @@ Public Class RegistTests
         Assert.False(Registered())
         Assert.False(dialog.IsDisposed)
         dialog.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreachableServerIsReported()
+        Dim dialog As New regist
+        server.Close()
+        Try
+            Assert.Contains("SocketException", Assert.Single(Register(dialog, "Taro", "taro@mail.test", "taro@mail.test")))
+            Assert.False(Registered())
+            Assert.False(dialog.IsDisposed)
+        Finally
+            server.Open()
+            dialog.Close()
+        End Try
     End Sub
 
     <Theory>

@@ -20,19 +20,33 @@ Public MustInherit Class RegistryTest
 
 End Class
 
-' Starts the registration server's stand-in (stubs/) in this process, unless one already has port 80.
+' Runs the registration server's stand-in (stubs/) in this process, on port 80.
 Public Class RegistServerFixture
 
+    Private listener As TcpListener
+
     Public Sub New()
-        Dim listener As New TcpListener(IPAddress.Loopback, 80)
-        Try
-            listener.Start()
-        Catch ex As SocketException
-            Return
-        End Try
-        Dim server As New Thread(Sub() RegistServer.RegistServer.Serve(listener))
+        Open()
+    End Sub
+
+    Public Sub Open()
+        Dim listening As New TcpListener(IPAddress.Loopback, 80)
+        listening.Start()
+        listener = listening
+        Dim server As New Thread(Sub()
+                                     Try
+                                         RegistServer.RegistServer.Serve(listening)
+                                     Catch ex As Exception
+                                         ' Close ends Serve here.
+                                     End Try
+                                 End Sub)
         server.IsBackground = True
         server.Start()
+    End Sub
+
+    ' Stops the stand-in, so that the server can't be reached.
+    Public Sub Close()
+        listener.Stop()
     End Sub
 
 End Class
@@ -44,8 +58,11 @@ Friend Module Ticking
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub() tick()
         timer.Start()
-        action()
-        timer.Dispose()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
     End Sub
 
     ' Runs the action while the timer closes each message box that it opens; returns their texts.
