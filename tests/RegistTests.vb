@@ -16,6 +16,19 @@ Public Class RegistTests
         Return Answered(AddressOf dialog.Button1.PerformClick)
     End Function
 
+    ' Registers in a new dialog, which must stay open with nothing stored; returns the message boxes' texts.
+    Private Shared Function NotRegistered(ByVal name As String, ByVal email1 As String, ByVal email2 As String) As List(Of String)
+        Dim dialog As New regist
+        Try
+            Dim texts As List(Of String) = Register(dialog, name, email1, email2)
+            Assert.False(Registered())
+            Assert.False(dialog.IsDisposed)
+            Return texts
+        Finally
+            dialog.Close()
+        End Try
+    End Function
+
     Private Shared Function Registered() As Boolean
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("software\Mchecker\regist")
         Return key IsNot Nothing AndAlso CStr(key.GetValue("regist")) = "REGOK"
@@ -55,24 +68,16 @@ Public Class RegistTests
 
     <Fact>
     Public Sub RegistrationTheServerRefusesIsReported()
-        Dim dialog As New regist
-        Assert.Contains("ユーザ登録に失敗しました", Register(dialog, "", "taro@mail.test", "taro@mail.test"))
-        Assert.False(Registered())
-        Assert.False(dialog.IsDisposed)
-        dialog.Close()
+        Assert.Contains("ユーザ登録に失敗しました", NotRegistered("", "taro@mail.test", "taro@mail.test"))
     End Sub
 
     <Fact>
     Public Sub AnUnreachableServerIsReported()
-        Dim dialog As New regist
         server.Close()
         Try
-            Assert.Contains("SocketException", Assert.Single(Register(dialog, "Taro", "taro@mail.test", "taro@mail.test")))
-            Assert.False(Registered())
-            Assert.False(dialog.IsDisposed)
+            Assert.Contains("SocketException", Assert.Single(NotRegistered("Taro", "taro@mail.test", "taro@mail.test")))
         Finally
             server.Open()
-            dialog.Close()
         End Try
     End Sub
 
@@ -80,11 +85,7 @@ Public Class RegistTests
     <InlineData("taro@mail.test", "jiro@mail.test")>
     <InlineData("taro.mail.test", "taro.mail.test")>
     Public Sub AddressesThatDoNotMatchOrLackAnAtAreNotSent(ByVal email1 As String, ByVal email2 As String)
-        Dim dialog As New regist
-        Assert.Equal({"E-mailアドレスを確認してください"}, Register(dialog, "Taro", email1, email2))
-        Assert.False(Registered())
-        Assert.False(dialog.IsDisposed)
-        dialog.Close()
+        Assert.Equal({"E-mailアドレスを確認してください"}, NotRegistered("Taro", email1, email2))
     End Sub
 
     <Fact>
