@@ -8,7 +8,6 @@ Module http_post
         Dim myTcpClient As TcpClient
         Dim myNetworkStream As NetworkStream
         Dim sLine As String = ""
-        Dim msg As String = ""
         '接続　受信
         myTcpClient = New TcpClient
         myTcpClient.ReceiveTimeout = 10000
