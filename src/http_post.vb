@@ -37,14 +37,14 @@ Module http_post
     ByVal enc As Encoding _
 ) As String
         Dim buf(bufferSize - 1) As Byte
-        Dim sendSize As Integer
+        Dim readSize As Integer
         Dim recvData As String = ""
         Dim resMemoryStream As New MemoryStream
         MsgBox("start")
         Do
-            sendSize = stream.Read(buf, 0, buf.Length)
+            readSize = stream.Read(buf, 0, buf.Length)
             MsgBox("")
-            resMemoryStream.Write(buf, 0, sendSize)
+            resMemoryStream.Write(buf, 0, readSize)
             recvData = enc.GetString(resMemoryStream.ToArray)
         Loop While stream.DataAvailable
         MsgBox("2")

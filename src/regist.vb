@@ -16,7 +16,7 @@ Public Class regist
         Dim regkey As RegistryKey
         Dim MyTcpClient As TcpClient
         Dim MyNetworkStream As NetworkStream
-        Dim Lentgh As Integer
+        Dim Length As Integer
         Dim ex As Exception
         Dim answer As String
 
@@ -34,13 +34,13 @@ Public Class regist
         'body部の生成
         body = "email=" & Uri.EscapeDataString(reg_email_1.Text) & "&name=" & Uri.EscapeDataString(reg_name.Text) & "&soft=Mchecker&var=1.00"
         'bodyのサイズ
-        Lentgh = body.Length
+        Length = body.Length
 
         '送信データの生成
         body = "POST /regist.cgi HTTP/1.0" + vbCrLf + "Host: www.userreg.example:80" + vbCrLf + _
         "Content-Type: application/x-www-form-urlencoded" + vbCrLf + _
         "User-Agent: Mchecker ver 1.00" + vbCrLf + _
-        "Content-Length: " & Lentgh & vbCrLf + vbCrLf & _
+        "Content-Length: " & Length & vbCrLf + vbCrLf & _
         body
 
         '送信データのバイト型配列の生成
@@ -88,15 +88,15 @@ Public Class regist
     ByVal enc As Encoding _
 ) As String
         Dim buf(bufferSize - 1) As Byte
-        Dim sendSize As Integer
+        Dim readSize As Integer
         Dim recvData As String = ""
         Dim resMemoryStream As New MemoryStream
 
         Do
-            sendSize = stream.Read(buf, 0, buf.Length)
-            resMemoryStream.Write(buf, 0, sendSize)
+            readSize = stream.Read(buf, 0, buf.Length)
+            resMemoryStream.Write(buf, 0, readSize)
             recvData = enc.GetString(resMemoryStream.ToArray)
-        Loop While sendSize > 0
+        Loop While readSize > 0
 
         resMemoryStream.Close()
 
