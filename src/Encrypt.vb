@@ -26,9 +26,9 @@ Module Encrypt
 
         '暗号化する
         Dim encStream As New System.IO.MemoryStream
-        Dim desdencrypt As System.Security.Cryptography.ICryptoTransform = des.CreateEncryptor
+        Dim desEncrypt As System.Security.Cryptography.ICryptoTransform = des.CreateEncryptor
         Dim cryptStream As New System.Security.Cryptography.CryptoStream( _
-            encStream, desdencrypt, System.Security.Cryptography.CryptoStreamMode.Write)
+            encStream, desEncrypt, System.Security.Cryptography.CryptoStreamMode.Write)
         cryptStream.Write(bytesStr, 0, bytesStr.Length)
         cryptStream.FlushFinalBlock()
 
@@ -66,10 +66,10 @@ Module Encrypt
 
         Dim encStream As New System.IO.MemoryStream(bytesStr)
 
-        Dim desdencrypt As System.Security.Cryptography.ICryptoTransform = _
+        Dim desDecrypt As System.Security.Cryptography.ICryptoTransform = _
             des.CreateDecryptor()
         Dim cryptStream As New System.Security.Cryptography.CryptoStream( _
-            encStream, desdencrypt, System.Security.Cryptography.CryptoStreamMode.Read)
+            encStream, desDecrypt, System.Security.Cryptography.CryptoStreamMode.Read)
         Dim strmReader As New System.IO.StreamReader( _
             cryptStream, System.Text.Encoding.UTF8)
         'Byte型の配列を文字列にして返す
@@ -101,7 +101,7 @@ Module Encrypt
             Dim j As Integer = 0
             Dim i As Integer
             For i = 0 To bytes.Length - 1
-                newBytes(j) = CType(newBytes(j) Xor bytes(i), Byte)
+                newBytes(j) = newBytes(j) Xor bytes(i)
                 j += 1
                 If j >= newBytes.Length Then j = 0
             Next
