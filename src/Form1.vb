@@ -52,9 +52,7 @@ Partial Public Class Form1
         rKey.SetValue("port", t_port.Text)
         rKey.SetValue("user", t_user.Text)
 
-        Dim pass As String = t_pass.Text
-        pass = Encrypt.EncryptString(pass, "kggsphhwlx")
-        rKey.SetValue("pass", pass)
+        rKey.SetValue("pass", Encrypt.EncryptString(t_pass.Text, "kggsphhwlx"))
         rKey.Close()
         Me.Close()
     End Sub
